@@ -35,7 +35,7 @@ Public Class Form1
     ''' Goes up three levels from the per-user application data folder, which My builds from
     ''' company, product and version, so the history stays in place across versions.
     ''' </summary>
-    Private historySaveJsonPath As String = New DirectoryInfo(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData).Parent.Parent.Parent.FullName & "\Talnotra.net\ヘルプ図の作成\hdm.json"
+    Private historySaveJsonPath As String = Path.Combine(New DirectoryInfo(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData).Parent.Parent.Parent.FullName, "Talnotra.net", "ヘルプ図の作成", "hdm.json")
 
     Private loadWorkEvent As New EventHandler(AddressOf LoadWork)
 
@@ -779,7 +779,7 @@ Public Class Form1
         Dim imageFilePath = RenderInfoItem.BasicInfo.ImageSourcePath
         If (imageFilePath = "") Then Return ""
 
-        Return Path.GetDirectoryName(imageFilePath) & "\" & Path.GetFileNameWithoutExtension(imageFilePath) & ".hdmwork"
+        Return Path.Combine(Path.GetDirectoryName(imageFilePath), Path.GetFileNameWithoutExtension(imageFilePath) & ".hdmwork")
     End Function
 
     Private Sub ButtonLoadContent_Click(sender As Object, e As EventArgs) Handles ButtonLoadContent.Click
@@ -876,7 +876,7 @@ Public Class Form1
             ' When the image is not at its stored path, the same file name beside the work file is
             ' tried, so a work file and its image can be moved together.
             If Not File.Exists(RenderInfoItem.BasicInfo.ImageSourcePath) Then
-                RenderInfoItem.BasicInfo.ImageSourcePath = Path.GetDirectoryName(workFilePath) + "\" + Path.GetFileName(RenderInfoItem.BasicInfo.ImageSourcePath)
+                RenderInfoItem.BasicInfo.ImageSourcePath = Path.Combine(Path.GetDirectoryName(workFilePath), Path.GetFileName(RenderInfoItem.BasicInfo.ImageSourcePath))
             End If
 
 
@@ -914,7 +914,7 @@ Public Class Form1
         ' Render(False) leaves a separate export-sized bitmap in RenderCache.
         Render(False)
         Dim renderImage = RenderCache
-        renderImage.Save(Path.GetDirectoryName(RenderInfoItem.BasicInfo.ImageSourcePath) & "\ヘルプ図_" & (Path.GetFileNameWithoutExtension(RenderInfoItem.BasicInfo.ImageSourcePath)) & "_" & (Now).ToString("yyyyMMdd-HHmmss") & ".png", Imaging.ImageFormat.Png)
+        renderImage.Save(Path.Combine(Path.GetDirectoryName(RenderInfoItem.BasicInfo.ImageSourcePath), "ヘルプ図_" & (Path.GetFileNameWithoutExtension(RenderInfoItem.BasicInfo.ImageSourcePath)) & "_" & (Now).ToString("yyyyMMdd-HHmmss") & ".png"), Imaging.ImageFormat.Png)
         ' This must follow the save, because mouse-move overlays repaint from RenderCache and
         ' expect the edit canvas with its frame.
         Render(True)
