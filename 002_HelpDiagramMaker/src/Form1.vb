@@ -143,7 +143,9 @@ Public Class Form1
                 If (Math.Abs(e.X - oneInfo.polyX2) < 15 AndAlso Math.Abs(e.Y - oneInfo.polyY2) < 15) Then
                     ToolStripMenuItemObjectEditDelete.Tag = oneInfo
                     ToolStripMenuItemObjectEditTitle.Text = Mid("0①②③④⑤⑥⑦⑧⑨⑩⑪⑫⑬⑭⑮⑯⑰⑱⑲⑳", oneInfo.number + 1, 1) & "  " & oneInfo.caption
-                    ToolStripMenuItemObjectEditCaption.Text = oneInfo.caption
+                    ' Set through the hosted text box, as typing sets it: under Mono the item's own Text
+                    ' also raises TextChanged once while it still holds the old text.
+                    ToolStripMenuItemObjectEditCaption.TextBox.Text = oneInfo.caption
                     ContextMenuObjectEdit.Show(Me.PictureBox1, e.X + 1, e.Y - 50)
 
                     Exit Sub

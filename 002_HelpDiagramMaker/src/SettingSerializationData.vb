@@ -18,8 +18,11 @@ Public Class SettingSerializationData
 
     Public Sub Save(targetHistoryCollection As List(Of HistoryItem), jsonFilePath As String)
         Me.historyCollection = targetHistoryCollection
-        Dim jsonConverter As New JsonQueryStringConverter
-        Dim jsonString As String = jsonConverter.ConvertValueToString(Me, GetType(SettingSerializationData))
-        File.WriteAllText(jsonFilePath, jsonString)
+        ' Written as WorkSerializationData writes its JSON.
+        Using jsonStream As New MemoryStream()
+            Dim jsonSerializer As New Json.DataContractJsonSerializer(GetType(SettingSerializationData))
+            jsonSerializer.WriteObject(jsonStream, Me)
+            File.WriteAllBytes(jsonFilePath, jsonStream.ToArray())
+        End Using
     End Sub
 End Class

@@ -79,8 +79,12 @@ Public Class WorkSerializationData
         Me.imageheight = RenderInfoItem.BasicInfo.ImageHeight
         Me.captioncol1left = RenderInfoItem.BasicInfo.CaptionColumnLeft(0)
         Me.captioncol2left = RenderInfoItem.BasicInfo.CaptionColumnLeft(1)
-        Dim jsonConverter As New JsonQueryStringConverter
-        Dim jsonString As String = jsonConverter.ConvertValueToString(Me, GetType(WorkSerializationData))
-        Return jsonString
+        ' The serializer that JsonQueryStringConverter hands on to is called directly, since Mono's
+        ' ConvertValueToString writes only the type name.
+        Using jsonStream As New MemoryStream()
+            Dim jsonSerializer As New Json.DataContractJsonSerializer(GetType(WorkSerializationData))
+            jsonSerializer.WriteObject(jsonStream, Me)
+            Return Text.Encoding.UTF8.GetString(jsonStream.ToArray())
+        End Using
     End Function
 End Class
