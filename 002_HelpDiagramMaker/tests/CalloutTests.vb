@@ -6,14 +6,15 @@ Public Class CalloutTests
     <Fact>
     Public Sub ACalloutIsAddedAndNumberedClockwise()
         Using form = OpenPicture()
+            AddCallout(form, 100, 250, 50, 250, "左")
+            AddCallout(form, 300, 300, 300, 360, "下")
             AddCallout(form, 300, 200, 400, 200, "右")
             AddCallout(form, 100, 100, 100, 50, "上")
 
             Dim items = Callouts(form).OrderBy(Function(item) item.number).ToList()
-            Assert.Equal({"上", "右"}, items.Select(Function(item) item.caption))
-            Assert.Equal({1, 2}, items.Select(Function(item) item.number))
-            Assert.Equal(New Point(100, 15), New Point(items(0).polyX2, items(0).polyY2))
-            Assert.Equal(New Point(465, 200), New Point(items(1).polyX2, items(1).polyY2))
+            Assert.Equal({"上", "右", "下", "左"}, items.Select(Function(item) item.caption))
+            Assert.Equal({1, 2, 3, 4}, items.Select(Function(item) item.number))
+            Assert.Equal({New Point(100, 15), New Point(465, 200), New Point(300, 365), New Point(15, 250)}, items.Select(Function(item) New Point(item.polyX2, item.polyY2)))
         End Using
     End Sub
 

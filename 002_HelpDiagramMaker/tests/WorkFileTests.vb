@@ -117,6 +117,27 @@ Public Class WorkFileTests
     End Sub
 
     <Fact>
+    Public Sub AWorkFileThatIsMissingOrUnreadableIsRefused()
+        Using form = OpenPicture()
+            AddCallout(form, 100, 100, 100, 50, "一")
+            form.ButtonLoadContent.PerformClick()
+            Assert.Equal("無効な操作：作業経過データが作られていないか、移動または削除されています。", Status(form))
+            Assert.Single(Callouts(form))
+
+            File.WriteAllText(Path.ChangeExtension(RenderInfoItem.BasicInfo.ImageSourcePath, ".hdmwork"), "{")
+            Dim message As String = Nothing
+            AnswerNextDialog(Sub(dialog)
+                                 message = dialog.Text
+                                 dialog.Close()
+                             End Sub)
+            form.ButtonLoadContent.PerformClick()
+            Assert.Equal("エラー", message)
+            Assert.Equal("", RenderInfoItem.BasicInfo.ImageSourcePath)
+            Assert.Empty(Callouts(form))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AWorkFileMovedWithItsPictureIsOpenedFromTheFileDialog()
         Dim movedWork As String
         Using form = OpenPicture()
