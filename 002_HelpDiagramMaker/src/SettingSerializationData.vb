@@ -18,11 +18,7 @@ Public Class SettingSerializationData
 
     Public Sub Save(targetHistoryCollection As List(Of HistoryItem), jsonFilePath As String)
         Me.historyCollection = targetHistoryCollection
-        ' Written as WorkSerializationData writes its JSON.
-        Using jsonStream As New MemoryStream()
-            Dim jsonSerializer As New Json.DataContractJsonSerializer(GetType(SettingSerializationData))
-            jsonSerializer.WriteObject(jsonStream, Me)
-            File.WriteAllBytes(jsonFilePath, jsonStream.ToArray())
-        End Using
+        Dim jsonString As String = WorkSerializationData.ConvertValueToJson(Me, GetType(SettingSerializationData))
+        File.WriteAllText(jsonFilePath, jsonString)
     End Sub
 End Class

@@ -79,11 +79,17 @@ Public Class WorkSerializationData
         Me.imageheight = RenderInfoItem.BasicInfo.ImageHeight
         Me.captioncol1left = RenderInfoItem.BasicInfo.CaptionColumnLeft(0)
         Me.captioncol2left = RenderInfoItem.BasicInfo.CaptionColumnLeft(1)
-        ' The serializer that JsonQueryStringConverter hands on to is called directly, since Mono's
-        ' ConvertValueToString writes only the type name.
+        Return ConvertValueToJson(Me, GetType(WorkSerializationData))
+    End Function
+
+    ''' <summary>
+    ''' Calls the serializer that JsonQueryStringConverter hands on to directly, since Mono's
+    ''' ConvertValueToString writes only the type name. SettingSerializationData writes through it too.
+    ''' </summary>
+    Friend Shared Function ConvertValueToJson(value As Object, valueType As Type) As String
         Using jsonStream As New MemoryStream()
-            Dim jsonSerializer As New Json.DataContractJsonSerializer(GetType(WorkSerializationData))
-            jsonSerializer.WriteObject(jsonStream, Me)
+            Dim jsonSerializer As New Json.DataContractJsonSerializer(valueType)
+            jsonSerializer.WriteObject(jsonStream, value)
             Return Text.Encoding.UTF8.GetString(jsonStream.ToArray())
         End Using
     End Function
