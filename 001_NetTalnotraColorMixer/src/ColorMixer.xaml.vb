@@ -80,7 +80,7 @@ Public Class ColorMixer
             Return isAlphaCollapse
         End Get
         Set(ByVal value As Boolean)
-            If value = True Then
+            If value = True AndAlso isAlphaCollapse = False Then
                 LabelAlpha.Visibility = Windows.Visibility.Collapsed
                 RectangleAlphaBack.Visibility = Windows.Visibility.Collapsed
                 RectangleAlphaFront.Visibility = Windows.Visibility.Collapsed
@@ -220,6 +220,11 @@ Public Class ColorMixer
         Set(ByVal value As ColorAgent.HsvColor)
             hsvColorValue = value
             colorChangedFromHsvValue = True
+            ' An equal RGB color raises no property callback, so the refresh and notice are made here.
+            If ColorAgent.HsvColor.ToColor(hsvColorValue) = Color Then
+                RefreshSlider()
+                OnColorChangeed()
+            End If
             Color = ColorAgent.HsvColor.ToColor(hsvColorValue)
             colorChangedFromHsvValue = False
         End Set

@@ -269,6 +269,7 @@ Public Class Form1
                         Me.Cursor = Cursors.SizeWE
                         ToolStripStatusLabelMain.Text = "左右にドラッグしてキャプションの位置を調整します。"
                     Else
+                        Me.Cursor = Cursors.Default
                         ToolStripStatusLabelMain.Text = "イメージをクリックして、説明の位置を指定します。また、ドラッグすると水平または垂直範囲を指定できます。"
                     End If
 
@@ -309,7 +310,9 @@ Public Class Form1
                         rangeX2 = rangeX1
                         rangeY2 = e.Y
                     End If
-                    g.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(90, Color.Red))), rangeX1 - 20, rangeY1 - 20, ImageMargin, ImageMargin)
+                    Using centerBrush As New SolidBrush(Color.FromArgb(90, Color.Red)), centerPen As New Pen(centerBrush)
+                        g.DrawRectangle(centerPen, rangeX1 - 20, rangeY1 - 20, ImageMargin, ImageMargin)
+                    End Using
                     自動範囲線(g, Color.RoyalBlue, rangeX1, rangeY1, rangeX2, rangeY2)
                 End Using
 
@@ -325,7 +328,9 @@ Public Class Form1
                     g.DrawImage(RenderCache, 0, 0)
 
                     '中央点
-                    g.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(90, Color.Red))), rangeX1 - 20, rangeY1 - 20, ImageMargin, ImageMargin)
+                    Using centerBrush As New SolidBrush(Color.FromArgb(90, Color.Red)), centerPen As New Pen(centerBrush)
+                        g.DrawRectangle(centerPen, rangeX1 - 20, rangeY1 - 20, ImageMargin, ImageMargin)
+                    End Using
                     g.DrawLine(Pens.Silver, rangeX1, rangeY1 - 100, rangeX1, rangeY1 + 100)
                     g.DrawLine(Pens.Silver, rangeX1 - 100, rangeY1, rangeX1 + 100, rangeY1)
                 End Using
@@ -349,7 +354,9 @@ Public Class Form1
                     g.DrawImage(RenderCache, 0, 0)
 
                     '中央点
-                    g.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(90, Color.Red))), polyX1 - 20, polyY1 - 20, ImageMargin, ImageMargin)
+                    Using centerBrush As New SolidBrush(Color.FromArgb(90, Color.Red)), centerPen As New Pen(centerBrush)
+                        g.DrawRectangle(centerPen, polyX1 - 20, polyY1 - 20, ImageMargin, ImageMargin)
+                    End Using
 
                     ' The range end ticks are drawn on the side away from the cursor, so they
                     ' point away from the leader.
@@ -379,7 +386,9 @@ Public Class Form1
                     g.DrawImage(RenderCache, 0, 0)
 
                     '中央点
-                    g.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(90, Color.Red))), polyX1 - 20, polyY1 - 20, ImageMargin, ImageMargin)
+                    Using centerBrush As New SolidBrush(Color.FromArgb(90, Color.Red)), centerPen As New Pen(centerBrush)
+                        g.DrawRectangle(centerPen, polyX1 - 20, polyY1 - 20, ImageMargin, ImageMargin)
+                    End Using
                     If rangeType <> RangeTypeEnum.Point Then
                         自動範囲線(g, Color.RoyalBlue, rangeX1, rangeY1, rangeX2, rangeY2)
                     End If
@@ -542,19 +551,24 @@ Public Class Form1
 
                     ' The font grows by 2 pt per captionSizeR step, and the text is lifted by the
                     ' same step so it stays level with its numbered circle.
-                    g.DrawString(oneInfo.caption, New Font("メイリオ", 13 + oneInfo.captionSizeR * 2), Brushes.Black, New Point(キャプション位置x(oneInfo) + 16, キャプション位置y(oneInfo) - 11 - oneInfo.captionSizeR))
+                    Using captionFont As New Font("メイリオ", 13 + oneInfo.captionSizeR * 2)
+                        g.DrawString(oneInfo.caption, captionFont, Brushes.Black, New Point(キャプション位置x(oneInfo) + 16, キャプション位置y(oneInfo) - 11 - oneInfo.captionSizeR))
+                    End Using
 
                 End With
             Next
         End Using
 
         ' The cache keeps the clean render, so mouse-move overlays can be erased by redrawing it.
+        ' The bitmap it replaces, an earlier clone or an export bitmap, is released.
+        Dim oldCache = RenderCache
         If editModeRender Then
             RenderCache = DirectCast(PictureBox1.Image.Clone(), Image)
             PictureBox1.Refresh()
         Else
             RenderCache = imageO
         End If
+        If oldCache IsNot Nothing Then oldCache.Dispose()
     End Sub
 
     ''' <summary>
@@ -787,7 +801,7 @@ Public Class Form1
     Private Sub ButtonLoadContent_Click(sender As Object, e As EventArgs) Handles ButtonLoadContent.Click
         If (RenderInfoItem.BasicInfo.ImageSourcePath = "") Then
             ' The history menu is built only while it holds just the two fixed items, so it is
-            ' filled once per session with the 20 newest entries.
+            ' filled with the 20 newest entries once, and again after LoadWork drops a gone entry.
             If ContextMenuHistory.Items.Count <= 2 Then    '（２つは、「作業経過ファイルを開く」ボタンと下線）
                 Dim id = 1
                 For Each data In From oneHistory In HistoryCollection Order By oneHistory.DateTicksModified Descending Take 20 Let DateModified = New DateTime(oneHistory.DateTicksModified) Select oneHistory.WorkFilePath, DateModified
@@ -855,6 +869,14 @@ Public Class Form1
             ' list stop offering it.
             If RenderInfoItem.BasicInfo.ImageSourcePath = "" Then     '画像を読み込んでいない場合は、履歴ボタンからの実行と判別できる
                 HistoryCollection = (From oneHistory In HistoryCollection Where oneHistory.WorkFilePath.ToLower <> workSaveJsonPath.ToLower).ToList
+                Try
+                    Call New SettingSerializationData().Save(HistoryCollection, historySaveJsonPath)
+                Catch ex As Exception
+                End Try
+                ' The history menu is emptied, so its next opening builds it again without the entry.
+                While ContextMenuHistory.Items.Count > 2
+                    ContextMenuHistory.Items.RemoveAt(2)
+                End While
                 RefreshJumpList()
                 workSaveJsonPath = ""
                 ToolStripStatusLabelMain.Text = "エラー：作業経過データが移動または削除されています。"
@@ -891,6 +913,12 @@ Public Class Form1
             RenderInfoItem.BasicInfo.ImageSourcePath = ""
             RenderInfoCollection.Clear()
             workSaveJsonPath = ""
+            ' With nothing loaded, the controls go back to how the program starts.
+            Label5.Visible = True
+            PictureBox1.Enabled = False
+            ButtonSaveContent.Enabled = False
+            ButtonOutputPngImage.Enabled = False
+            ButtonAllCaptionSizeChange.Enabled = False
             MsgBox("この途中経過は無効です。" + vbCrLf + "正しく読み込みできないか、画像ファイルが見つかりません。", MsgBoxStyle.Exclamation, "エラー")
         End Try
     End Sub
@@ -916,12 +944,13 @@ Public Class Form1
         ' Render(False) leaves a separate export-sized bitmap in RenderCache.
         Render(False)
         Dim renderImage = RenderCache
-        renderImage.Save(Path.Combine(Path.GetDirectoryName(RenderInfoItem.BasicInfo.ImageSourcePath), "ヘルプ図_" & (Path.GetFileNameWithoutExtension(RenderInfoItem.BasicInfo.ImageSourcePath)) & "_" & (Now).ToString("yyyyMMdd-HHmmss") & ".png"), Imaging.ImageFormat.Png)
+        Dim outputTime = Now
+        renderImage.Save(Path.Combine(Path.GetDirectoryName(RenderInfoItem.BasicInfo.ImageSourcePath), "ヘルプ図_" & (Path.GetFileNameWithoutExtension(RenderInfoItem.BasicInfo.ImageSourcePath)) & "_" & outputTime.ToString("yyyyMMdd-HHmmss") & ".png"), Imaging.ImageFormat.Png)
         ' This must follow the save, because mouse-move overlays repaint from RenderCache and
         ' expect the edit canvas with its frame.
         Render(True)
 
-        ToolStripStatusLabelMain.Text = "画像ファイルと同じパスに、 ヘルプ図_" & Path.GetFileNameWithoutExtension(RenderInfoItem.BasicInfo.ImageSourcePath) & "_" & (Now).ToString("yyyyMMdd-HHmmss") & ".png を出力しました。"
+        ToolStripStatusLabelMain.Text = "画像ファイルと同じパスに、 ヘルプ図_" & Path.GetFileNameWithoutExtension(RenderInfoItem.BasicInfo.ImageSourcePath) & "_" & outputTime.ToString("yyyyMMdd-HHmmss") & ".png を出力しました。"
     End Sub
 
     Private Sub LoadHistory()
@@ -946,8 +975,7 @@ Public Class Form1
             json.Save(HistoryCollection, historySaveJsonPath)
 
         Catch ex As Exception
-            ' If writing fails, the in-memory history is emptied as well.
-            HistoryCollection = New List(Of HistoryItem)
+            ' If writing fails, the history stays in memory, so the next save writes it whole.
 
         End Try
 

@@ -46,7 +46,10 @@ Public Class WorkFileTests
             AddCallout(form, 100, 100, 100, 50, "一")
             AddCallout(form, 300, 200, 400, 200, "二")
             AddCallout(form, 200, 300, 200, 360, "三")
+            Dim editCache = DirectCast(Field(form, "RenderCache"), Image)
             form.ButtonOutputPngImage.PerformClick()
+            ' Each render lets go of the bitmap it replaces.
+            Assert.Throws(Of ArgumentException)(Function() editCache.Width)
 
             Dim folder = Path.GetDirectoryName(RenderInfoItem.BasicInfo.ImageSourcePath)
             Dim output = Directory.GetFiles(folder, "ヘルプ図_画面_*.png").Single()
