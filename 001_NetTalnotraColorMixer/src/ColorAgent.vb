@@ -105,30 +105,30 @@ Public Class ColorAgent
             v2 = CType(Fix(hsvColorValue.V * (1 - hsvColorValue.S * t) * 255), Byte)
             v3 = CType(Fix(hsvColorValue.V * (1 - hsvColorValue.S * (1 - t)) * 255), Byte)
 
-            Dim flag As Double
-            flag = Fix(hsvColorValue.H / 60.0)
+            Dim sector As Double
+            sector = Fix(hsvColorValue.H / 60.0)
             ' A sector of 6 only occurs for H exactly 360, which is the same hue as 0.
-            If flag = 0 OrElse flag = 6 Then
+            If sector = 0 OrElse sector = 6 Then
                 rgbColorValue.R = CType(Fix(hsvColorValue.V * 255.0), Byte)
                 rgbColorValue.G = v3
                 rgbColorValue.B = v1
-            ElseIf flag = 1 Then
+            ElseIf sector = 1 Then
                 rgbColorValue.R = v2
                 rgbColorValue.G = CType(Fix(hsvColorValue.V * 255.0), Byte)
                 rgbColorValue.B = v1
-            ElseIf flag = 2 Then
+            ElseIf sector = 2 Then
                 rgbColorValue.R = v1
                 rgbColorValue.G = CType(Fix(hsvColorValue.V * 255.0), Byte)
                 rgbColorValue.B = v3
-            ElseIf flag = 3 Then
+            ElseIf sector = 3 Then
                 rgbColorValue.R = v1
                 rgbColorValue.G = v2
                 rgbColorValue.B = CType(Fix(hsvColorValue.V * 255.0), Byte)
-            ElseIf flag = 4 Then
+            ElseIf sector = 4 Then
                 rgbColorValue.R = v3
                 rgbColorValue.G = v1
                 rgbColorValue.B = CType(Fix(hsvColorValue.V * 255.0), Byte)
-            ElseIf flag = 5 Then
+            ElseIf sector = 5 Then
                 rgbColorValue.R = CType(Fix(hsvColorValue.V * 255.0), Byte)
                 rgbColorValue.G = v1
                 rgbColorValue.B = v2

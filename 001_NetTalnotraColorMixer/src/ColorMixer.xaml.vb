@@ -97,7 +97,7 @@ Public Class ColorMixer
         Me.InitializeComponent()
     End Sub
 
-    Private Sub HsvColorSelect_Initialized(sender As Object, e As EventArgs) Handles Me.Initialized
+    Private Sub ColorMixer_Initialized(sender As Object, e As EventArgs) Handles Me.Initialized
         ' Opaque pure blue is the starting color. Init needs the sliders that InitializeComponent
         ' created.
         hsvColorValue = ColorAgent.HsvColor.FromAhsv(1, 240, 1, 1)
@@ -181,7 +181,7 @@ Public Class ColorMixer
         RectangleAlphaFront.Fill = agt.GetSliderColorBrush(left, right)
     End Sub
 
-    Private Sub OnColorChangeed()
+    Private Sub OnColorChanged()
         RaiseEvent ColorChanged(Color)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("HtmlColor"))
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("HsvColor"))
@@ -210,7 +210,7 @@ Public Class ColorMixer
             mixer.hsvColorValue = ColorAgent.HsvColor.FromColor(CType(e.NewValue, Windows.Media.Color))
         End If
         mixer.RefreshSlider()
-        mixer.OnColorChangeed()
+        mixer.OnColorChanged()
     End Sub
 
     Public Property HsvColor As ColorAgent.HsvColor
@@ -223,7 +223,7 @@ Public Class ColorMixer
             ' An equal RGB color raises no property callback, so the refresh and notice are made here.
             If ColorAgent.HsvColor.ToColor(hsvColorValue) = Color Then
                 RefreshSlider()
-                OnColorChangeed()
+                OnColorChanged()
             End If
             Color = ColorAgent.HsvColor.ToColor(hsvColorValue)
             colorChangedFromHsvValue = False
@@ -255,7 +255,7 @@ Public Class ColorMixer
     End Property
 #End Region
 
-    Private Sub SliderHue_ValueChanged(sender As Object, e As System.Windows.RoutedPropertyChangedEventArgs(Of Double)) Handles SliderValue.ValueChanged, SliderSaturation.ValueChanged, SliderHue.ValueChanged, SliderAlpha.ValueChanged
+    Private Sub Slider_ValueChanged(sender As Object, e As System.Windows.RoutedPropertyChangedEventArgs(Of Double)) Handles SliderValue.ValueChanged, SliderSaturation.ValueChanged, SliderHue.ValueChanged, SliderAlpha.ValueChanged
         If sliderEventLock = True Then
             Exit Sub
         End If
