@@ -188,15 +188,15 @@ Public Class Form1
                 End If
 
             ElseIf (mode = 3) Then
-                Dim end0 As New RenderInfoItem()
-                end0.polyX2 = polyX2
-                end0.polyY2 = polyY2
+                Dim pendingEnd As New RenderInfoItem()
+                pendingEnd.polyX2 = polyX2
+                pendingEnd.polyY2 = polyY2
 
-                ' end0 holds only the pending end point. The click is ignored while any existing
+                ' pendingEnd holds only the end point. The click is ignored while any existing
                 ' item compares within 30 of it, the same test MouseMove uses for its warning.
-                With end0
-                    For Each itemx In RenderInfoCollection
-                        If (Math.Abs(itemx.CompareTo(end0)) < 30) Then Exit Sub
+                With pendingEnd
+                    For Each oneInfo In RenderInfoCollection
+                        If (Math.Abs(oneInfo.CompareTo(pendingEnd)) < 30) Then Exit Sub
                     Next
                 End With
 
@@ -212,25 +212,25 @@ Public Class Form1
                     Dim caption = InputBox("キャプションを入力してください。", "キャプションを入力", "説明" & RenderInfoCollection.Count + 1)
                     ' An empty or cancelled InputBox adds nothing and stays in mode 3.
                     If Not String.IsNullOrEmpty(caption) Then
-                        Dim end1 As New RenderInfoItem()
+                        Dim newInfo As New RenderInfoItem()
 
-                        end1.number = 0
-                        end1.caption = caption
+                        newInfo.number = 0
+                        newInfo.caption = caption
 
-                        end1.rangeType = rangeType
-                        end1.rangeX1 = rangeX1
-                        end1.rangeY1 = rangeY1
-                        end1.rangeX2 = rangeX2
-                        end1.rangeY2 = rangeY2
-                        end1.polyX1 = polyX1
-                        end1.polyY1 = polyY1
-                        end1.polyX2 = polyX2
-                        end1.polyY2 = polyY2
+                        newInfo.rangeType = rangeType
+                        newInfo.rangeX1 = rangeX1
+                        newInfo.rangeY1 = rangeY1
+                        newInfo.rangeX2 = rangeX2
+                        newInfo.rangeY2 = rangeY2
+                        newInfo.polyX1 = polyX1
+                        newInfo.polyY1 = polyY1
+                        newInfo.polyX2 = polyX2
+                        newInfo.polyY2 = polyY2
 
-                        With end1
+                        With newInfo
                             ' The snapshot comes before Add, so undo removes the new item.
                             PushUndoStack()
-                            RenderInfoCollection.Add(end1)
+                            RenderInfoCollection.Add(newInfo)
                             自動リナンバリング()
                             Render()
                             mode = 0
@@ -404,13 +404,13 @@ Public Class Form1
 
             '@終点部分
             Dim isNearBySamePos = False
-            Dim end0 As New RenderInfoItem()
-            end0.polyX2 = polyX2
-            end0.polyY2 = polyY2
+            Dim pendingEnd As New RenderInfoItem()
+            pendingEnd.polyX2 = polyX2
+            pendingEnd.polyY2 = polyY2
 
-            With end0
-                For Each itemx In RenderInfoCollection
-                    If (Math.Abs(itemx.CompareTo(end0)) < 30) Then
+            With pendingEnd
+                For Each oneInfo In RenderInfoCollection
+                    If (Math.Abs(oneInfo.CompareTo(pendingEnd)) < 30) Then
                         isNearBySamePos = True
                         Exit For
                     End If
@@ -511,9 +511,9 @@ Public Class Form1
     Private Sub Render(Optional editModeRender As Boolean = True)
         ' The export bitmap height fits exactly ceil(n / 2) caption rows. With 5 items:
         ' ImageHeight + 80 + 30 + 36 * 3 - 15 = ImageHeight + 203.
-        Dim imageO As Image = If(editModeRender, PictureBox1.Image, New Bitmap(RenderInfoItem.BasicInfo.ImageWidth + 80, RenderInfoItem.BasicInfo.ImageHeight + 80 + 30 + 36 * ((RenderInfoCollection.Count + 1) \ 2) - 15))
+        Dim targetImage As Image = If(editModeRender, PictureBox1.Image, New Bitmap(RenderInfoItem.BasicInfo.ImageWidth + 80, RenderInfoItem.BasicInfo.ImageHeight + 80 + 30 + 36 * ((RenderInfoCollection.Count + 1) \ 2) - 15))
 
-        Using g = Graphics.FromImage(imageO)
+        Using g = Graphics.FromImage(targetImage)
             g.Clear(Color.White)
 
             If editModeRender Then
@@ -566,7 +566,7 @@ Public Class Form1
             RenderCache = DirectCast(PictureBox1.Image.Clone(), Image)
             PictureBox1.Refresh()
         Else
-            RenderCache = imageO
+            RenderCache = targetImage
         End If
         If oldCache IsNot Nothing Then oldCache.Dispose()
     End Sub
@@ -736,8 +736,8 @@ Public Class Form1
 
         Dim sorted = From oneInfo In RenderInfoCollection Order By oneInfo
 
-        For offset0 = 1 To sorted.Count
-            sorted(offset0 - 1).number = offset0
+        For number = 1 To sorted.Count
+            sorted(number - 1).number = number
         Next
     End Sub
 
@@ -1079,7 +1079,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub ToolStripMenuItemObjectEditCaptionSize_Click(sender As Object, e As EventArgs) Handles ButtonAllCaptionSizeChange.Click
+    Private Sub ButtonAllCaptionSizeChange_Click(sender As Object, e As EventArgs) Handles ButtonAllCaptionSizeChange.Click
         Dim window = New Tool1()
         window.refRenderInfo = RenderInfoCollection
         ' The dialog gets delegates so it can take snapshots, undo and redraw on this form.
