@@ -435,7 +435,7 @@ Public Class Form1
             Const percentMax = 0.6
             Const paddingRate = 0.3
             Dim scopePercent = New Single(,) {{percentMin, percentMax}, {percentMin + paddingRate, percentMax + paddingRate}}
-            Dim columnScopeWidth = CInt(RenderInfoItem.BasicInfo.ImageWidth + RenderInfoItem.BasicInfo.ImageMargin * 2)
+            Dim columnScopeWidth = RenderInfoItem.BasicInfo.ImageWidth + RenderInfoItem.BasicInfo.ImageMargin * 2
 
             If positionX < scopePercent(index, 0) * columnScopeWidth Then
                 positionX = scopePercent(index, 0) * columnScopeWidth
@@ -943,9 +943,8 @@ Public Class Form1
     Private Sub ButtonOutputPngImage_Click(sender As Object, e As EventArgs) Handles ButtonOutputPngImage.Click
         ' Render(False) leaves a separate export-sized bitmap in RenderCache.
         Render(False)
-        Dim renderImage = RenderCache
         Dim outputTime = Now
-        renderImage.Save(Path.Combine(Path.GetDirectoryName(RenderInfoItem.BasicInfo.ImageSourcePath), "ヘルプ図_" & (Path.GetFileNameWithoutExtension(RenderInfoItem.BasicInfo.ImageSourcePath)) & "_" & outputTime.ToString("yyyyMMdd-HHmmss") & ".png"), Imaging.ImageFormat.Png)
+        RenderCache.Save(Path.Combine(Path.GetDirectoryName(RenderInfoItem.BasicInfo.ImageSourcePath), "ヘルプ図_" & (Path.GetFileNameWithoutExtension(RenderInfoItem.BasicInfo.ImageSourcePath)) & "_" & outputTime.ToString("yyyyMMdd-HHmmss") & ".png"), Imaging.ImageFormat.Png)
         ' This must follow the save, because mouse-move overlays repaint from RenderCache and
         ' expect the edit canvas with its frame.
         Render(True)
